@@ -80,7 +80,8 @@ Public Class serial_terminal
     End Sub
 
     Private Sub CopyOutput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyOutput.Click
-        TerminalBox.SelectAll()
+        ' Under Mono, SelectAll selects nothing once the output ends in a line break.
+        TerminalBox.Select(0, TerminalBox.TextLength)
         TerminalBox.Copy()
     End Sub
 
