@@ -79,6 +79,9 @@ Public Class BoardLine
         Process.Start("kill", line.Id.ToString()).WaitForExit()
         line.WaitForExit()
         If board IsNot Nothing Then board.WaitForExit()
+        Dim folder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Directory.Delete(folder, True)
     End Sub
 
 End Class

@@ -1,0 +1,32 @@
+Public Class SharedSerialClassTests
+
+    <Fact>
+    Public Sub QueriesOnTheOpenLine()
+        Using line As New BoardLine(BoardLine.GoodVersion)
+            Dim port As New SharedSerialClass With {.PortName = BoardLine.PortName}
+            port.Open()
+            Assert.Equal(BoardLine.GoodVersion, port.WriteReadLineCr("V?"))
+
+            port.ProtocolTimeout(50)
+            Assert.Equal("", port.WriteReadLineCr("XX"))
+
+            port.WriteCr("RE0")
+            Dim reply As String = ""
+            BoardLine.WaitFor(Function()
+                                  reply &= port.ReadMutex()
+                                  Return reply.EndsWith(vbCr)
+                              End Function)
+            Assert.Equal("0" & vbCr, reply)
+
+            port.Close()
+            port.Close()
+            Assert.False(port.isOpen())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MakeWhiteSpaceVisableShowsControlCharactersByCode()
+        Assert.Equal("a<13><10>", SharedSerialClass.MakeWhiteSpaceVisable("a" & vbCrLf))
+    End Sub
+
+End Class
