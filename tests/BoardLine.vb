@@ -59,11 +59,17 @@ Public Class BoardLine
         Return message
     End Function
 
-    ''' <summary>Shows a control window and opens its port on this line, as a user would.</summary>
-    Public Function OpenControl() As DotnetTermControl
+    ''' <summary>Shows a control window with this line's port picked in its list.</summary>
+    Public Shared Function ShowControl() As DotnetTermControl
         Dim control As New DotnetTermControl
         control.Show()
         control.CommPortComboBox.SelectedItem = PortName
+        Return control
+    End Function
+
+    ''' <summary>Shows a control window and opens its port on this line, as a user would.</summary>
+    Public Shared Function OpenControl() As DotnetTermControl
+        Dim control As DotnetTermControl = ShowControl()
         control.PortOpenCloseButton.PerformClick()
         Return control
     End Function

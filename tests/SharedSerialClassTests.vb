@@ -2,7 +2,7 @@ Public Class SharedSerialClassTests
 
     <Fact>
     Public Sub QueriesOnTheOpenLine()
-        Using line As New BoardLine(BoardLine.GoodVersion)
+        Using New BoardLine(BoardLine.GoodVersion)
             Dim port As New SharedSerialClass With {.PortName = BoardLine.PortName}
             port.Open()
             Assert.Equal(BoardLine.GoodVersion, port.WriteReadLineCr("V?"))

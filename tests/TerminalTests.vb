@@ -16,10 +16,8 @@ Public Class TerminalTests
 
     <Fact>
     Public Sub OpenSetsUpThePortAndShowsATerminalBelowAndCloseClosesIt()
-        Using line As New BoardLine()
-            Dim control As New DotnetTermControl
-            control.Show()
-            control.CommPortComboBox.SelectedItem = BoardLine.PortName
+        Using New BoardLine()
+            Dim control As DotnetTermControl = BoardLine.ShowControl()
             control.BitRateComboBox.Text = "19200"
             control.RadioButton3.Checked = True
             control.PortOpenCloseButton.PerformClick()
@@ -39,10 +37,8 @@ Public Class TerminalTests
 
     <Fact>
     Public Sub ABitRateThatIsNotANumberIsReportedAndThePortStaysClosed()
-        Using line As New BoardLine()
-            Dim control As New DotnetTermControl
-            control.Show()
-            control.CommPortComboBox.SelectedItem = BoardLine.PortName
+        Using New BoardLine()
+            Dim control As DotnetTermControl = BoardLine.ShowControl()
             control.BitRateComboBox.Text = "fast"
             Assert.StartsWith("PortOpenCloseButton_Click: ", BoardLine.ClickForMessage(control.PortOpenCloseButton))
             Assert.False(PortOf(control).isOpen())
@@ -52,8 +48,8 @@ Public Class TerminalTests
 
     <Fact>
     Public Sub EnterSendsTheCommandAndShowsTheReplyAndClearCopyAndTerminalWork()
-        Using line As New BoardLine(BoardLine.GoodVersion)
-            Dim control As DotnetTermControl = line.OpenControl()
+        Using New BoardLine(BoardLine.GoodVersion)
+            Dim control As DotnetTermControl = BoardLine.OpenControl()
             Dim terminal As serial_terminal = BoardLine.OpenTerminal()
             PressEnter(terminal, "V?")
             Assert.Equal(BoardLine.GoodVersion & vbCrLf, terminal.TerminalBox.Text)
