@@ -1,5 +1,3 @@
-Imports System.IO.Ports
-
 Public Class ControlWindowTests
 
     <Fact>

@@ -1,6 +1,3 @@
-Imports System.IO.Ports
-Imports System.Reflection
-
 Public Class TerminalTests
 
     Private Shared Function PortOf(ByVal control As DotnetTermControl) As SharedSerialClass

@@ -1,5 +1,3 @@
-Imports System.IO.Ports
-
 ''' <summary>
 ''' Stand-in for the board, a device these machines lack. It opens the far end of a virtual serial
 ''' line and answers the commands that dotnet term sends. A command ends with CR (an LF after it is
