@@ -108,7 +108,7 @@ Public Class SharedSerialClass
                     Text = Text + Chr(ReadByte())
                 Loop
                 SweepEndTime = Now - SweepStartTime
-                SweepUpDuration_ms = SweepEndTime.Seconds * 1000 + SweepEndTime.Milliseconds
+                SweepUpDuration_ms = CInt(SweepEndTime.TotalMilliseconds)
                 If DebugPrint Then
                     Debug.Print(SweepUpDuration_ms.ToString)
                 End If

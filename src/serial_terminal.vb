@@ -67,7 +67,7 @@ Public Class serial_terminal
                         ' here.
                         TerminalBox.AppendText(port.WriteReadLine(TerminalCommand.Text & Chr(&HD)) & vbCrLf)
                         SweepEndTime = Now - SweepStartTime
-                        SweepUpDuration_ms = SweepEndTime.Seconds * 1000 + SweepEndTime.Milliseconds
+                        SweepUpDuration_ms = CInt(SweepEndTime.TotalMilliseconds)
                         Debug.Print("SweepLaser ms: " & SweepUpDuration_ms.ToString)
                     End If
                 End If

@@ -10,6 +10,12 @@ Public Class SharedSerialClassTests
             port.ProtocolTimeout(50)
             Assert.Equal("", port.WriteReadLineCr("XX"))
 
+            ' A timeout of a minute or more still ends when no CR comes.
+            port.ProtocolTimeout(60000)
+            Dim query As Task(Of String) = Task.Run(Function() port.WriteReadLineCr("XX"))
+            Assert.True(query.Wait(TimeSpan.FromSeconds(90)))
+            Assert.Equal("", query.Result)
+
             port.WriteCr("RE0")
             Dim reply As String = ""
             BoardLine.WaitFor(Function()
