@@ -185,12 +185,11 @@ Public Class DotnetTermControl
                 MsgBox("Could not verify presence of Board")
                 Exit Sub
             End If
-            ' The typed text, not newAddr, is sent and later compared, so the board's reply must
-            ' match it character for character.
-            SendString("WE0 " & tbNewNumber.Text, cbWantNewLine.Checked)
+            ' newAddr, not the typed text, is sent and compared, so leading zeros and spaces drop.
+            SendString("WE0 " & newAddr.ToString(), cbWantNewLine.Checked)
             trueAddr = SendString("RE0", cbWantNewLine.Checked)
-            If trueAddr = tbNewNumber.Text Then
-                SendString("BD" & tbNewNumber.Text, cbWantNewLine.Checked)
+            If trueAddr = newAddr.ToString() Then
+                SendString("BD" & newAddr.ToString(), cbWantNewLine.Checked)
                 VersionString = SendString("V?", cbWantNewLine.Checked)
                 If VersionString = VersionStringGood Then
                     MsgBox("New Address set and verified.")
