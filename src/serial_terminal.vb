@@ -74,7 +74,8 @@ Public Class serial_terminal
                 ' Set even when the port is closed, so Enter is never passed on to the text box.
                 e.Handled = True
             Catch ex As Exception
-                Debug.Print("TextBox1_KeyPress:" & ex.Message)
+                e.Handled = True
+                MsgBox("TextBox1_KeyPress:" & ex.Message)
             End Try
         End If
     End Sub
