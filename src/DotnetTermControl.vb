@@ -72,13 +72,13 @@ Public Class DotnetTermControl
         Return myTime.ToString("MM/dd/yyyy") & vbTab & myTime.ToString("hh:mm:ss") & vbTab & mySeconds.ToString()
     End Function
 
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub DotnetTermControl_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         sw_ascii_log.WriteLine("")
         sw_ascii_log.WriteLine("")
         sw_ascii_log.Close()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DotnetTermControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' False overwrites any log with the same name, and the name changes only once per second.
         sw_ascii_log = New System.IO.StreamWriter(timestamp_filename() + "-ascii_log.txt", False)

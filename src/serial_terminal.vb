@@ -54,7 +54,7 @@ Public Class serial_terminal
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TerminalCommand.KeyPress
+    Private Sub TerminalCommand_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TerminalCommand.KeyPress
         If e.KeyChar = vbCr Then
             Dim SweepUpDuration_ms As Integer
             Dim SweepStartTime, SweepDiffTime As DateTime
@@ -75,7 +75,7 @@ Public Class serial_terminal
                 e.Handled = True
             Catch ex As Exception
                 e.Handled = True
-                MsgBox("TextBox1_KeyPress:" & ex.Message)
+                MsgBox("TerminalCommand_KeyPress:" & ex.Message)
             End Try
         End If
     End Sub
