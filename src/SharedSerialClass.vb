@@ -49,7 +49,7 @@ Public Class SharedSerialClass
     ''' </summary>
     Public Sub Close()
         SyncLock mutex_bit
-            If CBool(isOpen()) Then
+            If isOpen() Then
                 MyBase.Close()
             End If
         End SyncLock
@@ -84,7 +84,7 @@ Public Class SharedSerialClass
         SyncLock mutex_bit
             Dim Text As String
             Dim SweepEndTime As TimeSpan
-            Dim SweepDiffTime, SweepStartTime As DateTime
+            Dim SweepStartTime As DateTime
             Dim SweepUpDuration_ms As Integer
 
             ' Stale input is dropped first so it is not taken as the reply.
@@ -97,7 +97,6 @@ Public Class SharedSerialClass
 
             Text = ""
             SweepStartTime = Now
-            SweepEndTime = New TimeSpan
             SweepEndTime = Now - SweepStartTime
             ' Runs at least once, so a timeout of 0 still collects bytes already buffered. Reading
             ' stops at the first CR, and later bytes stay in the buffer. On timeout the partial
@@ -115,7 +114,6 @@ Public Class SharedSerialClass
             Loop While (SweepUpDuration_ms < SleepTime_ms) And (Not Text.Contains(vbCr))
             Text = Text.Replace(Chr(&HD), "")
             Text = Text.Replace(Chr(&HA), "")
-            Text = Text & ""
             If DebugPrint Then
                 Debug.Print("<=" & Text & "=>")
             End If

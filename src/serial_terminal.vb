@@ -57,8 +57,8 @@ Public Class serial_terminal
     Private Sub TerminalCommand_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TerminalCommand.KeyPress
         If e.KeyChar = vbCr Then
             Dim SweepUpDuration_ms As Integer
-            Dim SweepStartTime, SweepDiffTime As DateTime
-            Dim SweepEndTime As TimeSpan = New TimeSpan
+            Dim SweepStartTime As DateTime
+            Dim SweepEndTime As TimeSpan
             Try
                 If Not IsNothing(port) Then
                     If port.isOpen = True Then
