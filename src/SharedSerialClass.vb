@@ -35,7 +35,7 @@ Public Class SharedSerialClass
         ' If a query held the lock when the data arrived, the bytes are already consumed and
         ' TerminalData is raised with an empty string.
         Text = ReadMutex()
-        Text = Text.Replace(Chr(&HD), vbCrLf)
+        Text = Text.Replace(vbCr, vbCrLf)
         RaiseEvent TerminalData(Me, Text)
     End Sub
     Public Sub SendTextToTerminal(ByRef Text As String)
@@ -71,10 +71,10 @@ Public Class SharedSerialClass
 
     Public Sub WriteCr(ByVal Query As String)
         Me.DiscardInBuffer()
-        Me.Write(Query & Chr(&HD))
+        Me.Write(Query & vbCr)
     End Sub
     Public Function WriteReadLineCr(ByVal Query As String) As String
-        Return WriteReadLine(Query & Chr(&HD), Timeout)
+        Return WriteReadLine(Query & vbCr, Timeout)
     End Function
     Public Function WriteReadLine(ByVal Query As String) As String
         Return WriteReadLine(Query, Timeout)
@@ -92,7 +92,7 @@ Public Class SharedSerialClass
             Me.Write(Query)
             Const DebugPrint As Boolean = True
             If DebugPrint Then
-                Debug.Print("=>" & Query.Replace(Chr(&HD), "<") & "=")
+                Debug.Print("=>" & Query.Replace(vbCr, "<") & "=")
             End If
 
             Text = ""
@@ -112,8 +112,8 @@ Public Class SharedSerialClass
                     Debug.Print(SweepUpDuration_ms.ToString)
                 End If
             Loop While (SweepUpDuration_ms < SleepTime_ms) And (Not Text.Contains(vbCr))
-            Text = Text.Replace(Chr(&HD), "")
-            Text = Text.Replace(Chr(&HA), "")
+            Text = Text.Replace(vbCr, "")
+            Text = Text.Replace(vbLf, "")
             If DebugPrint Then
                 Debug.Print("<=" & Text & "=>")
             End If

@@ -30,7 +30,7 @@ Public Class serial_terminal
         Dim Text As String = ""
 
         Text = port.ReadMutex
-        Text = Text.Replace(Chr(&HD), vbCrLf)
+        Text = Text.Replace(vbCr, vbCrLf)
         TextTermainal += Text
     End Sub
     Private Sub SerialCallbackTerminal(ByVal sender As Object, ByRef Text As String)
@@ -65,7 +65,7 @@ Public Class serial_terminal
                         SweepStartTime = Now
                         ' The reply comes back with CR and LF stripped, so the line break is added
                         ' here.
-                        TerminalBox.AppendText(port.WriteReadLine(TerminalCommand.Text & Chr(&HD)) & vbCrLf)
+                        TerminalBox.AppendText(port.WriteReadLine(TerminalCommand.Text & vbCr) & vbCrLf)
                         SweepEndTime = Now - SweepStartTime
                         SweepUpDuration_ms = CInt(SweepEndTime.TotalMilliseconds)
                         Debug.Print("SweepLaser ms: " & SweepUpDuration_ms.ToString)
